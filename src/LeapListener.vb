@@ -1,0 +1,70 @@
+Imports Leap
+''' <summary>
+''' Leap calls these overrides on its own thread, not the WPF UI thread.
+''' </summary>
+Public Class LeapListener : Inherits Leap.Listener
+
+    Public Delegate Sub SwipeEvent(ByVal sd As SwipeDirection)
+    Public Event LeapSwipe As SwipeEvent
+    Dim fingersCount As Int32
+
+    Public Overrides Sub OnConnect(ByVal ctlr As Leap.Controller)
+        ' Runs on every connect, so swipes stay enabled after the sensor reconnects.
+        ctlr.EnableGesture(Gesture.GestureType.TYPE_SWIPE)
+
+    End Sub
+
+    Public Overrides Sub OnFrame(ByVal ctlr As Leap.Controller)
+        Dim frame As Leap.Frame = ctlr.Frame()
+        If Not frame.Hands.IsEmpty Then
+            ' Only the first hand's fingers are checked, though gestures from any hand in the
+            ' frame are read.
+            Dim hand As Hand = frame.Hands(0)
+            Dim fingers As Leap.FingerList = hand.Fingers
+            If Not fingers.IsEmpty Then
+                Dim gestures As Leap.GestureList = frame.Gestures()
+                ' Gesture state is not checked, so every frame reporting a swipe raises an event.
+                For Each item As Gesture In gestures
+                    If item.Type = Gesture.GestureType.TYPE_SWIPE Then
+                        Dim swipGst As SwipeGesture = New SwipeGesture(item)
+                        ' The larger axis wins and z is ignored; a tie goes vertical. For example,
+                        ' direction (0.6, -0.8) gives Down.
+                        If Math.Abs(swipGst.Direction.x) > Math.Abs(swipGst.Direction.y) Then
+                            If swipGst.Direction.x > 0 Then
+                                SwipeAction(fingers, SwipeDirection.Right)
+                            Else
+                                SwipeAction(fingers, SwipeDirection.Left)
+                            End If
+                        Else
+                            If swipGst.Direction.y > 0 Then
+                                SwipeAction(fingers, SwipeDirection.Up)
+                            Else
+                                SwipeAction(fingers, SwipeDirection.Down)
+                            End If
+                        End If
+                    End If
+                Next
+            End If
+        End If
+    End Sub
+    Private Sub SwipeAction(ByVal fingers As Leap.FingerList, ByVal sd As SwipeDirection)
+        fingersCount = fingers.Count
+        ' Only exactly five fingers, an open hand, pass; any other count drops the swipe.
+        If fingersCount = 5 Then
+            Select Case sd
+                Case SwipeDirection.Left
+                    RaiseEvent LeapSwipe(SwipeDirection.Left)
+
+                Case SwipeDirection.Right
+                    RaiseEvent LeapSwipe(SwipeDirection.Right)
+
+                Case SwipeDirection.Up
+                    RaiseEvent LeapSwipe(SwipeDirection.Up)
+
+                Case SwipeDirection.Down
+                    RaiseEvent LeapSwipe(SwipeDirection.Down)
+
+            End Select
+        End If
+    End Sub
+End Class
