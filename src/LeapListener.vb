@@ -23,9 +23,9 @@ Public Class LeapListener : Inherits Leap.Listener
             Dim fingers As Leap.FingerList = hand.Fingers
             If Not fingers.IsEmpty Then
                 Dim gestures As Leap.GestureList = frame.Gestures()
-                ' Gesture state is not checked, so every frame reporting a swipe raises an event.
+                ' A swipe is reported over many frames; only its last (STATE_STOP) raises an event.
                 For Each item As Gesture In gestures
-                    If item.Type = Gesture.GestureType.TYPE_SWIPE Then
+                    If item.Type = Gesture.GestureType.TYPE_SWIPE AndAlso item.State = Gesture.GestureState.STATE_STOP Then
                         Dim swipGst As SwipeGesture = New SwipeGesture(item)
                         ' The larger axis wins and z is ignored; a tie goes vertical. For example,
                         ' direction (0.6, -0.8) gives Down.

@@ -11,8 +11,13 @@ Public Class LeapListenerTests
         AddHandler listener.LeapSwipe, Sub(sd) raised.Add(sd)
     End Sub
 
+    ''' <summary>
+    ''' One swipe, which the sensor reports over several frames.
+    ''' </summary>
     Private Sub Swipe(ByVal fingerCount As Int32, ByVal x As Single, ByVal y As Single)
-        ctlr.SendFrame(New Frame({New Hand(fingerCount)}, {New Gesture(Gesture.GestureType.TYPE_SWIPE, New Vector(x, y))}))
+        For Each state In {Gesture.GestureState.STATE_START, Gesture.GestureState.STATE_UPDATE, Gesture.GestureState.STATE_STOP}
+            ctlr.SendFrame(New Frame({New Hand(fingerCount)}, {New Gesture(Gesture.GestureType.TYPE_SWIPE, state, New Vector(x, y))}))
+        Next
     End Sub
 
     <Fact>
@@ -31,7 +36,7 @@ Public Class LeapListenerTests
     Public Sub OtherFingerCountsAndFramesWithoutHandRaiseNothing()
         ctlr.AddListener(listener)
         Swipe(4, 1, 0)
-        ctlr.SendFrame(New Frame({}, {New Gesture(Gesture.GestureType.TYPE_SWIPE, New Vector(1, 0))}))
+        ctlr.SendFrame(New Frame({}, {New Gesture(Gesture.GestureType.TYPE_SWIPE, Gesture.GestureState.STATE_STOP, New Vector(1, 0))}))
         Assert.Empty(raised)
     End Sub
 

@@ -34,11 +34,19 @@ Namespace Leap
             TYPE_SWIPE
         End Enum
 
+        Public Enum GestureState
+            STATE_START
+            STATE_UPDATE
+            STATE_STOP
+        End Enum
+
         Public ReadOnly Property Type As GestureType
+        Public ReadOnly Property State As GestureState
         Friend ReadOnly Property Direction As Vector
 
-        Public Sub New(ByVal type As GestureType, ByVal direction As Vector)
+        Public Sub New(ByVal type As GestureType, ByVal state As GestureState, ByVal direction As Vector)
             Me.Type = type
+            Me.State = state
             Me.Direction = direction
         End Sub
     End Class
