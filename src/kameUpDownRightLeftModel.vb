@@ -30,6 +30,13 @@ Public Class kameUpDownRightLeftModel : Implements System.ComponentModel.INotify
 
             AddHandler listener.LeapSwipe,
                 AddressOf Me.SwipeAction
+
+            ' Releases the sensor connection and its callback thread when the app shuts down.
+            AddHandler System.Windows.Application.Current.Exit,
+                Sub()
+                    ctlr.RemoveListener(listener)
+                    ctlr.Dispose()
+                End Sub
         End Sub
 
         Public Property kameTop As Double

@@ -15,6 +15,17 @@ Namespace Leap
             listener.OnConnect(Me)
         End Sub
 
+        Public Sub RemoveListener(ByVal listener As Listener)
+            listeners.Remove(listener)
+        End Sub
+
+        ''' <summary>
+        ''' Disconnects: no listener is called after this.
+        ''' </summary>
+        Public Sub Dispose()
+            listeners.Clear()
+        End Sub
+
         Public Sub EnableGesture(ByVal type As Gesture.GestureType)
             enabledGestures.Add(type)
         End Sub
