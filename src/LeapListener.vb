@@ -26,17 +26,17 @@ Public Class LeapListener : Inherits Leap.Listener
                 ' A swipe is reported over many frames; only its last (STATE_STOP) raises an event.
                 For Each item As Gesture In gestures
                     If item.Type = Gesture.GestureType.TYPE_SWIPE AndAlso item.State = Gesture.GestureState.STATE_STOP Then
-                        Dim swipGst As SwipeGesture = New SwipeGesture(item)
+                        Dim swipeGesture As SwipeGesture = New SwipeGesture(item)
                         ' The larger axis wins and z is ignored; a tie goes vertical. For example,
                         ' direction (0.6, -0.8) gives Down.
-                        If Math.Abs(swipGst.Direction.x) > Math.Abs(swipGst.Direction.y) Then
-                            If swipGst.Direction.x > 0 Then
+                        If Math.Abs(swipeGesture.Direction.x) > Math.Abs(swipeGesture.Direction.y) Then
+                            If swipeGesture.Direction.x > 0 Then
                                 SwipeAction(fingers, SwipeDirection.Right)
                             Else
                                 SwipeAction(fingers, SwipeDirection.Left)
                             End If
                         Else
-                            If swipGst.Direction.y > 0 Then
+                            If swipeGesture.Direction.y > 0 Then
                                 SwipeAction(fingers, SwipeDirection.Up)
                             Else
                                 SwipeAction(fingers, SwipeDirection.Down)
