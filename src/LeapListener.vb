@@ -6,7 +6,6 @@ Public Class LeapListener : Inherits Leap.Listener
 
     Public Delegate Sub SwipeEvent(ByVal sd As SwipeDirection)
     Public Event LeapSwipe As SwipeEvent
-    Dim fingersCount As Int32
 
     Public Overrides Sub OnConnect(ByVal ctlr As Leap.Controller)
         ' Runs on every connect, so swipes stay enabled after the sensor reconnects.
@@ -48,9 +47,8 @@ Public Class LeapListener : Inherits Leap.Listener
         End If
     End Sub
     Private Sub SwipeAction(ByVal fingers As Leap.FingerList, ByVal sd As SwipeDirection)
-        fingersCount = fingers.Count
         ' Only exactly five fingers, an open hand, pass; any other count drops the swipe.
-        If fingersCount = 5 Then
+        If fingers.Count = 5 Then
             Select Case sd
                 Case SwipeDirection.Left
                     RaiseEvent LeapSwipe(SwipeDirection.Left)
